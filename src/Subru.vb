@@ -16,7 +16,7 @@ Module SubRu
         Return Directory.GetDirectories(BRes)
     End Function
     Public Function GetCof(ByVal FileN) As String()
-        Dim BRes As String = Path.ChangeExtension(FileN, "")
+        Dim BRes As String = Path.ChangeExtension(FileN, Nothing)
         BRes = Path.Combine(BRes, "C")
         Return Directory.GetDirectories(BRes)
     End Function
