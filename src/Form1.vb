@@ -5,7 +5,7 @@ Public Class Form1
 
         Try
 
-            Dim con(8) As String
+            Dim con() As String
 
             Dim IO As Integer = 0
             Dim CfgSlot As Integer = 0
@@ -33,6 +33,7 @@ Public Class Form1
             Dim ConIO As Integer
 
             co = SubRu.ReadSet(FileN)
+            ReDim con(co.Length)
 
             '[Configuration]を読み出す
             Do
@@ -86,7 +87,7 @@ Public Class Form1
             Do
                 ' Sections are matched only in ascending order because a grows by one per found or
                 ' cut-short section. A "[Config.2]" placed before "[Config.1]" is never read. con
-                ' has slots 0 to 8, so a section number above 8 raises and ends in the Catch.
+                ' has a slot for each line, so every section number that can be reached fits.
                 If InStr(co(i), "[Config." & a.ToString & "]") Then
                     i += 1
                     If i = co.Length Then
