@@ -21,7 +21,6 @@ Public Class Form1
             Dim OutW As String = ""
 
             Dim D() As String
-            Dim ConName As String
             Dim Data() As String
             Dim ValC As Integer
 
@@ -419,7 +418,6 @@ LoopEnd:
 
             If File.Exists(.FileName) = False Then Exit Sub
             Dim FileN As String = .FileName
-            Dim SEX As String
             SubRu.FText = Path.GetFileNameWithoutExtension(FileN)
             Como = SubRu.GetCof(FileN)
             SubRu.Cfg = Path.GetFileName(Como(0))
@@ -493,7 +491,6 @@ LoopEnd:
 
     Private Sub CSV保存ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CSV保存ToolStripMenuItem.Click
 
-        Dim ss As String
         Dim i As Integer
         Dim i2 As Integer
         Dim ss1(5) As String
@@ -542,7 +539,6 @@ LoopEnd:
 
         If File.Exists(FileN) = False Then Exit Sub
 
-        Dim SEX As String
         SubRu.FText = Path.GetFileNameWithoutExtension(FileN)
         Como = SubRu.GetCof(FileN)
         SubRu.Cfg = Path.GetFileName(Como(0))
@@ -574,7 +570,6 @@ LoopEnd:
 
             Dim str1 As String
             Dim str2 As String
-            Dim b As Integer
             Dim cnt As Integer = 0
             Dim i As Integer
             Dim Index As Integer

@@ -8,8 +8,8 @@ Public Class Form2
         Dim ColumnN() As String = TTH.Split(",")
         Dim I As Integer, Data() As String
 
-        Dim No As Integer, VName As String, VEna As String, VAddress As String, CM As String
-        Dim DataN() As String, ColumnI() As String
+        Dim No As Integer, VName As String, VAddress As String, CM As String
+        Dim DataN() As String
 
         With ListView1
             .Clear()
