@@ -1,4 +1,4 @@
-Imports System.io
+Imports System.IO
 Public Class Form2
     Private TTH As String = "コンフィグレーション,リソース,,,POU名,変数グループ名,変数ブロック,変数名,アドレス,データ形,初期値,コメント"
     Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -208,7 +208,7 @@ Public Class Form2
     ''' Width and Height are the outer form size, including border and title bar, hence the fixed
     ''' margins.
     ''' </summary>
-    Private Sub Form1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
+    Private Sub Form2_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
         With ListView1
             .Width = Me.Width - 30
             .Height = Me.Height - 80
