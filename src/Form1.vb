@@ -8,7 +8,7 @@ Public Class Form1
             Dim con() As String
 
             Dim IO As Integer = 0
-            Dim CfgSlot As Integer = 0
+            Dim InWords As Integer = 0
             Dim UnitIO() As String
             Dim i As Integer = 0
             Dim s As String
@@ -364,8 +364,8 @@ LoopEnd:
 
                         Dim Cate As String = .SubItems(1).Text
                         Dim Typ As String = .SubItems(2).Text
-                        CfgSlot = Val(.SubItems(3).Text)
-                        Dim SX_Slot As Integer = Val(.SubItems(4).Text)
+                        InWords = Val(.SubItems(3).Text)
+                        Dim OutWords As Integer = Val(.SubItems(4).Text)
                         Dim Tyw As String
 
 
@@ -380,7 +380,7 @@ LoopEnd:
                             ' Val("") is 0, so an empty count is treated as below 4. A card with
                             ' IW 8 and no OW gets BOOL. Only both counts at 4 or more, e.g. IW 4
                             ' OW 8, give WORD.
-                            If CfgSlot < 4 Or SX_Slot < 4 Then
+                            If InWords < 4 Or OutWords < 4 Then
                                 Tyw = "BOOL"
                             Else
                                 Tyw = "WORD"
@@ -573,15 +573,15 @@ LoopEnd:
             Dim cnt As Integer = 0
             Dim i As Integer
             Dim Index As Integer
-            Dim CfgSlot As Integer
-            Dim SX_Slot As Integer
+            Dim InWords As Integer
+            Dim OutWords As Integer
 
             ' Only the first selected row is split.
             With .SelectedItems(0)
                 str1 = .SubItems(0).Text
                 str2 = .SubItems(1).Text
-                CfgSlot = Val(.SubItems(3).Text)
-                SX_Slot = Val(.SubItems(4).Text)
+                InWords = Val(.SubItems(3).Text)
+                OutWords = Val(.SubItems(4).Text)
                 Index = .Index + 1
                 ' Renaming the row to "RIO_Master" and clearing its type takes it out of the
                 ' preview export. Its I/O is then carried only by the slot rows inserted below.
@@ -593,8 +593,8 @@ LoopEnd:
             ' the selected row and numbered on from .0. For example, row "3" with input 2 and
             ' output 1 gives 3.0 and 3.1 with input 1, then 3.2 with output 1. An empty count
             ' yields no rows.
-            If CfgSlot <> 0 Then
-                For i = 1 To CfgSlot
+            If InWords <> 0 Then
+                For i = 1 To InWords
                     With .Items.Insert(Index, str1 & "." & cnt.ToString)
                         With .SubItems
                             .Add(str2)
@@ -608,8 +608,8 @@ LoopEnd:
                     Index += 1
                 Next
             End If
-            If SX_Slot <> 0 Then
-                For i = 1 To SX_Slot
+            If OutWords <> 0 Then
+                For i = 1 To OutWords
                     With .Items.Insert(Index, str1 & "." & cnt.ToString)
                         With .SubItems
                             .Add(str2)
