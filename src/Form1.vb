@@ -405,7 +405,7 @@ LoopEnd:
 
     Private Sub 読み出しToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 読み出しToolStripMenuItem.Click
 
-        Dim Como() As String
+        Dim Dirs() As String
 
         With OpenFileDialog1
             .Title = "Micrex-Sx プロジェクトの指定"
@@ -419,10 +419,10 @@ LoopEnd:
             If File.Exists(.FileName) = False Then Exit Sub
             Dim FileN As String = .FileName
             SubRu.FText = Path.GetFileNameWithoutExtension(FileN)
-            Como = SubRu.GetCof(FileN)
-            SubRu.Cfg = Path.GetFileName(Como(0))
-            Como = SubRu.GetRes(Como(0))
-            SubRu.Res = Path.GetFileName(Como(0))
+            Dirs = SubRu.GetCof(FileN)
+            SubRu.Cfg = Path.GetFileName(Dirs(0))
+            Dirs = SubRu.GetRes(Dirs(0))
+            SubRu.Res = Path.GetFileName(Dirs(0))
 
             FileN = SubRu.SetFile(FileN)
             If File.Exists(FileN) Then
@@ -535,15 +535,15 @@ LoopEnd:
            Handles ListView1.DragDrop
         ' Only the first dropped file is used, and the steps below match the open-menu handler.
         Dim FileN As String = e.Data.GetData(DataFormats.FileDrop)(0)
-        Dim Como() As String
+        Dim Dirs() As String
 
         If File.Exists(FileN) = False Then Exit Sub
 
         SubRu.FText = Path.GetFileNameWithoutExtension(FileN)
-        Como = SubRu.GetCof(FileN)
-        SubRu.Cfg = Path.GetFileName(Como(0))
-        Como = SubRu.GetRes(Como(0))
-        SubRu.Res = Path.GetFileName(Como(0))
+        Dirs = SubRu.GetCof(FileN)
+        SubRu.Cfg = Path.GetFileName(Dirs(0))
+        Dirs = SubRu.GetRes(Dirs(0))
+        SubRu.Res = Path.GetFileName(Dirs(0))
 
         ' MainRu gets the path returned by SetFile, and only if that file exists. The status
         ' labels below are updated either way.

@@ -251,9 +251,9 @@ Public Class Form2
                 End With
                 ' Any existing file is overwritten, and the text is written as Shift-JIS. Values
                 ' are not quoted, so a comma inside one adds columns.
-                Dim SR As New StreamWriter(FN, False, DfEnc)
-                SR.Write(FBN)
-                SR.Close()
+                Dim SW As New StreamWriter(FN, False, DfEnc)
+                SW.Write(FBN)
+                SW.Close()
             End If
         End With
     End Sub
